@@ -14,13 +14,24 @@ Public Class StartTests
 
     <Fact>
     Public Sub SavesSettingsWhenMainFormCloses()
-        Dim saved = False
-        AddHandler Global.My.MySettings.Default.SettingsSaving, Sub() saved = True
-        Using closer As New Timer With {.Interval = 500}
-            AddHandler closer.Tick, Sub() If Application.OpenForms.Count > 0 Then Application.OpenForms(0).Close()
-            closer.Start()
-            Global.My.MyProject.Application.Run(New String() {})
-        End Using
-        Assert.True(saved)
+        Dim domain = AppDomain.CreateDomain("App", Nothing, AppDomain.CurrentDomain.SetupInformation)
+        Try
+            domain.DoCallBack(AddressOf ReadSettingsThenCloseMainForm)
+            domain.ExecuteAssembly(GetType(Global.My.MySettings).Assembly.Location)
+            Assert.Equal(True, domain.GetData("saved"))
+        Finally
+            AppDomain.Unload(domain)
+        End Try
+    End Sub
+
+    Private Shared Sub ReadSettingsThenCloseMainForm()
+        Dim closer As New Timer With {.Interval = 500}
+        AddHandler closer.Tick,
+            Sub()
+                closer.Stop()
+                AddHandler Global.My.MySettings.Default.SettingsSaving, Sub() AppDomain.CurrentDomain.SetData("saved", True)
+                Application.OpenForms(0).Close()
+            End Sub
+        closer.Start()
     End Sub
 End Class
